@@ -4,6 +4,7 @@ Public Class StartTests
     Public Sub ClosingTheMainWindowSavesTheSettingsOnce()
         Dim saved = 0
         AddHandler Global.My.MySettings.Default.SettingsSaving, Sub() saved += 1
+        ' a second use of the settings, so a handler registered twice would save twice
         Global.My.Settings.Reload()
         Dim closeMainForm As EventHandler = Nothing
         closeMainForm = Sub()
